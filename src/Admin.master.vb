@@ -1,0 +1,27 @@
+Option Explicit On
+
+Imports System.Web.UI.WebControls
+Imports System.Web.UI
+
+Public Class Admin1
+    Inherits System.Web.UI.MasterPage
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+
+        If Session("contactFirstName") <> "" Then
+
+            If Session("adminContactID") > 0 Then
+                lblWelcome.Text = "Welcome " + Session("contactFirstName") + "<div style=""font-size:10px;"">(logged in as " + Session("contactLoggedinAsFirstName") + ")<br /><a href='/control/profile.aspx?logoff=true'>(logoff " + Session("contactLoggedinAsFirstName") + ")</a></div>"
+            Else
+                lblWelcome.Text = "Welcome " + Session("contactFirstName") + "  <a href='/control/profile.aspx?logoff=true'>(logoff)</a>"
+            End If
+
+            lblWelcome.Visible = True
+
+        End If
+
+    End Sub
+
+
+End Class
