@@ -1,0 +1,59 @@
+Imports System.Net
+Imports System.Net.Http
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' A browser-like visitor of the started site (http://127.0.0.1:8080): keeps its cookies, does not
+''' follow redirects, and posts a page's forms with its hidden fields.
+''' </summary>
+Public Class Site
+    Public Const Base As String = "http://127.0.0.1:8080"
+
+    Private ReadOnly client As HttpClient
+    Public Property Status As HttpStatusCode
+    Public Property Location As String
+    Public Property Body As String
+    Public Property Url As String
+
+    Public Sub New()
+        client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()})
+    End Sub
+
+    Public Function [Get](path As String) As String
+        Return Send(New HttpRequestMessage(HttpMethod.Get, Base & path))
+    End Function
+
+    ''' <summary>Follows redirects from path and returns the path the visitor ends on.</summary>
+    Public Function Follow(path As String) As String
+        [Get](path)
+        While Location IsNot Nothing
+            [Get](Location)
+        End While
+        Return New Uri(Url).PathAndQuery
+    End Function
+
+    ''' <summary>Posts the current page's form back with its hidden fields, the given fields and the button.</summary>
+    Public Function Post(fields As IDictionary(Of String, String)) As String
+        Dim form As New Dictionary(Of String, String)
+        For Each m As Match In Regex.Matches(Body, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
+            form(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value)
+        Next
+        For Each kv In fields
+            form(kv.Key) = kv.Value
+        Next
+        Dim action As String = WebUtility.HtmlDecode(Regex.Match(Body, "<form method=""post"" action=""([^""]*)""").Groups(1).Value)
+        Dim request As New HttpRequestMessage(HttpMethod.Post, New Uri(New Uri(Url), action))
+        request.Content = New FormUrlEncodedContent(form)
+        request.Headers.Referrer = New Uri(Url)
+        Return Send(request)
+    End Function
+
+    Private Function Send(request As HttpRequestMessage) As String
+        Dim response As HttpResponseMessage = client.SendAsync(request).Result
+        Status = response.StatusCode
+        Location = If(response.Headers.Location Is Nothing, Nothing, New Uri(request.RequestUri, response.Headers.Location).PathAndQuery)
+        Body = response.Content.ReadAsStringAsync().Result
+        Url = request.RequestUri.ToString()
+        Return Body
+    End Function
+End Class
