@@ -8,12 +8,44 @@ ROOT=$(cd "$(dirname "$0")" && pwd)
 RUN=${CALLERO_RUN:-/tmp/callero-run}
 export MONO_IOMAP=all
 
+PGBIN=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
+PGPORT=5433
+
 build() {
     dotnet build "$ROOT/src/CalleRo.vbproj" -nologo -v q
+    dotnet build "$ROOT/stubs/SqlServer/SqlServer.vbproj" -nologo -v q
+}
+
+# PostgreSQL runs as the postgres user from a data folder of its own.
+as_postgres() {
+    if [ "$(id -u)" = 0 ]; then runuser -u postgres -- "$@"; else "$@"; fi
+}
+
+# Starts PostgreSQL with a fresh database loaded from db/, then the SQL Server stand-in.
+start_database() {
+    mkdir -p "$RUN/pg" "$RUN/pgsock"
+    [ "$(id -u)" = 0 ] && chown postgres "$RUN/pg" "$RUN/pgsock"
+    [ -f "$RUN/pg/PG_VERSION" ] || as_postgres "$PGBIN/initdb" -D "$RUN/pg" -A trust -U postgres >/dev/null
+    as_postgres "$PGBIN/pg_ctl" -D "$RUN/pg" -l "$RUN/pg/server.log" -w \
+        -o "-c listen_addresses=127.0.0.1 -c port=$PGPORT -c unix_socket_directories=$RUN/pgsock" start >/dev/null
+    local psql="env PGOPTIONS=-cclient_min_messages=warning psql -h 127.0.0.1 -p $PGPORT -U postgres -v ON_ERROR_STOP=1 -q"
+    $psql -d postgres -c "DROP DATABASE IF EXISTS callero" -c "CREATE DATABASE callero"
+    $psql -d callero -c "ALTER DATABASE callero SET search_path = dbo, public" -c "SET search_path = dbo, public" \
+        -f "$ROOT/stubs/SqlServer/bridge.sql" -f "$ROOT/db/schema.sql" -f "$ROOT/db/procedures.sql"
+    CALLERO_PG="Host=127.0.0.1;Port=$PGPORT;Username=postgres;Database=callero" \
+        setsid dotnet "$ROOT/stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll" >"$RUN/sqlserver.log" 2>&1 &
+    echo $! >"$RUN/sqlserver.pid"
+    for _ in $(seq 1 30); do
+        (echo >/dev/tcp/127.0.0.1/1433) 2>/dev/null && return 0
+        sleep 1
+    done
+    echo "the SQL Server stand-in did not start" >&2
+    return 1
 }
 
 start() {
     mkdir -p "$RUN/nginx"
+    start_database
     setsid fastcgi-mono-server4 --applications=/:"$ROOT/src" --socket=tcp:127.0.0.1:9000 \
         >"$RUN/fastcgi.log" 2>&1 &
     echo $! >"$RUN/fastcgi.pid"
@@ -53,6 +85,8 @@ CONF
 stop() {
     [ -f "$RUN/nginx.pid" ] && kill "$(cat "$RUN/nginx.pid")" 2>/dev/null || true
     [ -f "$RUN/fastcgi.pid" ] && kill -- -"$(cat "$RUN/fastcgi.pid")" 2>/dev/null || true
+    [ -f "$RUN/sqlserver.pid" ] && kill -- -"$(cat "$RUN/sqlserver.pid")" 2>/dev/null || true
+    [ -f "$RUN/pg/postmaster.pid" ] && as_postgres "$PGBIN/pg_ctl" -D "$RUN/pg" -m fast stop >/dev/null || true
     rm -f "$RUN"/*.pid
 }
 
