@@ -48,6 +48,18 @@ Public Class Site
         Return Send(request)
     End Function
 
+    Public Const Admin As String = "admin@callero.example"
+
+    ''' <summary>Logs in on control/login.aspx with the contact log-in; returns where it was sent.</summary>
+    Public Function LogIn(email As String, password As String) As String
+        [Get]("/control/login.aspx")
+        Post(New Dictionary(Of String, String) From {
+            {"ctl00$adminContentPlaceholder$myLogin$UserName", email},
+            {"ctl00$adminContentPlaceholder$myLogin$Password", password},
+            {"ctl00$adminContentPlaceholder$myLogin$LoginButton", "Log In"}})
+        Return Location
+    End Function
+
     Private Function Send(request As HttpRequestMessage) As String
         Dim response As HttpResponseMessage = client.SendAsync(request).Result
         Status = response.StatusCode
