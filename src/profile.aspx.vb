@@ -8,8 +8,8 @@ Public Class profile
     Inherits System.Web.UI.Page
 
     ''' <summary>
-    ''' Every request, postbacks included, rebinds the alert settings grid, so each child grid is
-    ''' rebuilt from the database before any click handler runs.
+    ''' The first request binds the alert settings grid; postbacks keep it from view state, so the
+    ''' values a user posts in a child grid reach its update handler.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         'if the visitor wants to logoff, redirect to the login page (after clearing sessions)
@@ -31,7 +31,7 @@ Public Class profile
         'If this is an unauthorized visitor...sorry...get outta here!
         If Session("contactID") = Nothing Or Session("contactID") < 1 Then
             Response.Redirect("/control/login.aspx")
-        Else
+        ElseIf Not IsPostBack Then
             Me.gvAlertsSettings.DataSource = GetParentTableData()
             Me.gvAlertsSettings.DataBind()
         End If

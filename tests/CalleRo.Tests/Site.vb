@@ -35,8 +35,8 @@ Public Class Site
     ''' <summary>Posts the current page's form back with its hidden fields, the given fields and the button.</summary>
     Public Function Post(fields As IDictionary(Of String, String)) As String
         Dim form As New Dictionary(Of String, String)
-        For Each m As Match In Regex.Matches(Body, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
-            form(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value)
+        For Each m As Match In Regex.Matches(Body, "<input [^>]*type=""hidden""[^>]*>")
+            form(Regex.Match(m.Value, "name=""([^""]+)""").Groups(1).Value) = WebUtility.HtmlDecode(Regex.Match(m.Value, "value=""([^""]*)""").Groups(1).Value)
         Next
         For Each kv In fields
             form(kv.Key) = kv.Value
@@ -46,6 +46,12 @@ Public Class Site
         request.Content = New FormUrlEncodedContent(form)
         request.Headers.Referrer = New Uri(Url)
         Return Send(request)
+    End Function
+
+    ''' <summary>What a browser sends for the checked box of that name: its value, or "on" without one.</summary>
+    Public Function Checkbox(name As String) As String
+        Dim m As Match = Regex.Match(Body, "name=""" & Regex.Escape(name) & """[^>]*?value=""([^""]*)""")
+        Return If(m.Success, m.Groups(1).Value, "on")
     End Function
 
     Public Const Admin As String = "admin@callero.example"
