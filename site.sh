@@ -12,6 +12,7 @@ PGBIN=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
 PGPORT=5433
 
 build() {
+    (cd "$ROOT/src" && npm install --no-audit --no-fund --silent)
     dotnet build "$ROOT/src/CalleRo.vbproj" -nologo -v q
     dotnet build "$ROOT/stubs/SqlServer/SqlServer.vbproj" -nologo -v q
 }

@@ -19,8 +19,11 @@ Public Class Site
         client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()})
     End Sub
 
+    ''' <summary>Gets a page, with the current page as referrer, as a followed link sends it.</summary>
     Public Function [Get](path As String) As String
-        Return Send(New HttpRequestMessage(HttpMethod.Get, Base & path))
+        Dim request As New HttpRequestMessage(HttpMethod.Get, Base & path)
+        If Url IsNot Nothing Then request.Headers.Referrer = New Uri(Url)
+        Return Send(request)
     End Function
 
     ''' <summary>Follows redirects from path and returns the path the visitor ends on.</summary>
