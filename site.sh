@@ -32,7 +32,7 @@ start_database() {
     local psql="env PGOPTIONS=-cclient_min_messages=warning psql -h 127.0.0.1 -p $PGPORT -U postgres -v ON_ERROR_STOP=1 -q"
     $psql -d postgres -c "DROP DATABASE IF EXISTS callero" -c "CREATE DATABASE callero"
     $psql -d callero -c "ALTER DATABASE callero SET search_path = dbo, public" -c "SET search_path = dbo, public" \
-        -f "$ROOT/stubs/SqlServer/bridge.sql" -f "$ROOT/db/schema.sql" -f "$ROOT/db/procedures.sql"
+        -f "$ROOT/stubs/SqlServer/bridge.sql" -f "$ROOT/db/schema.sql" -f "$ROOT/db/procedures.sql" -f "$ROOT/db/membership.sql"
     CALLERO_PG="Host=127.0.0.1;Port=$PGPORT;Username=postgres;Database=callero" \
         setsid dotnet "$ROOT/stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll" >"$RUN/sqlserver.log" 2>&1 &
     echo $! >"$RUN/sqlserver.pid"

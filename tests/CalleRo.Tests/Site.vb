@@ -10,13 +10,14 @@ Public Class Site
     Public Const Base As String = "http://127.0.0.1:8080"
 
     Private ReadOnly client As HttpClient
+    Private ReadOnly jar As New CookieContainer()
     Public Property Status As HttpStatusCode
     Public Property Location As String
     Public Property Body As String
     Public Property Url As String
 
     Public Sub New()
-        client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()})
+        client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = jar})
     End Sub
 
     ''' <summary>Gets a page, with the current page as referrer, as a followed link sends it.</summary>
@@ -55,6 +56,22 @@ Public Class Site
     Public Function Checkbox(name As String) As String
         Dim m As Match = Regex.Match(Body, "name=""" & Regex.Escape(name) & """[^>]*?value=""([^""]*)""")
         Return If(m.Success, m.Groups(1).Value, "on")
+    End Function
+
+    Public ReadOnly Property Cookies As String
+        Get
+            Return jar.GetCookieHeader(New Uri(Base))
+        End Get
+    End Property
+
+    ''' <summary>Signs a site account in with the LoginUser control; returns where it was sent.</summary>
+    Public Function LogInUser(userName As String, password As String) As String
+        [Get]("/control/login.aspx?ReturnUrl=%2fcontrol%2fadmin.aspx")
+        Post(New Dictionary(Of String, String) From {
+            {"ctl00$adminContentPlaceholder$LoginUser$UserName", userName},
+            {"ctl00$adminContentPlaceholder$LoginUser$Password", password},
+            {"ctl00$adminContentPlaceholder$LoginUser$LoginButton", "Log In"}})
+        Return Location
     End Function
 
     Public Const Admin As String = "admin@callero.example"
