@@ -15,6 +15,22 @@ build() {
     (cd "$ROOT/src" && npm install --no-audit --no-fund --silent)
     dotnet build "$ROOT/src/CalleRo.vbproj" -nologo -v q
     dotnet build "$ROOT/stubs/SqlServer/SqlServer.vbproj" -nologo -v q
+    dotnet build "$ROOT/stubs/Smtp/Smtp.vbproj" -nologo -v q
+}
+
+# The contact form's mail goes to the SMTP stand-in: the code's host name resolves to this machine,
+# and Mono trusts the stand-in's certificate for that name. Messages land in $RUN/mail.
+start_mail() {
+    local host=smtp.office365.com dir="$RUN/smtp"
+    grep -q " $host\$" /etc/hosts || echo "127.0.0.1 $host" >>/etc/hosts
+    if [ ! -f "$dir/cert.pem" ]; then
+        mkdir -p "$dir"
+        openssl req -x509 -newkey rsa:2048 -nodes -days 365 -subj "/CN=$host" -addext "subjectAltName=DNS:$host" \
+            -keyout "$dir/key.pem" -out "$dir/cert.pem" 2>/dev/null
+        cert-sync --user "$dir/cert.pem" >/dev/null
+    fi
+    OPENSSL_CONF="$ROOT/stubs/Smtp/openssl.cnf" setsid dotnet "$ROOT/stubs/Smtp/bin/Debug/net10.0/Smtp.dll" "$RUN/mail" "$dir/cert.pem" "$dir/key.pem" >"$RUN/smtp.log" 2>&1 &
+    echo $! >"$RUN/smtp.pid"
 }
 
 # PostgreSQL runs as the postgres user from a data folder of its own.
@@ -47,6 +63,7 @@ start_database() {
 start() {
     mkdir -p "$RUN/nginx"
     start_database
+    start_mail
     setsid fastcgi-mono-server4 --applications=/:"$ROOT/src" --socket=tcp:127.0.0.1:9000 \
         >"$RUN/fastcgi.log" 2>&1 &
     echo $! >"$RUN/fastcgi.pid"
@@ -86,6 +103,7 @@ CONF
 stop() {
     [ -f "$RUN/nginx.pid" ] && kill "$(cat "$RUN/nginx.pid")" 2>/dev/null || true
     [ -f "$RUN/fastcgi.pid" ] && kill -- -"$(cat "$RUN/fastcgi.pid")" 2>/dev/null || true
+    [ -f "$RUN/smtp.pid" ] && kill -- -"$(cat "$RUN/smtp.pid")" 2>/dev/null || true
     [ -f "$RUN/sqlserver.pid" ] && kill -- -"$(cat "$RUN/sqlserver.pid")" 2>/dev/null || true
     [ -f "$RUN/pg/postmaster.pid" ] && as_postgres "$PGBIN/pg_ctl" -D "$RUN/pg" -m fast stop >/dev/null || true
     rm -f "$RUN"/*.pid

@@ -1,0 +1,20 @@
+Public Class ContactTests
+
+    <Fact>
+    Public Sub ContactFormMailsTheFiveFieldsAndShowsTheAlert()
+        Dim folder As String = IO.Path.Combine(If(Environment.GetEnvironmentVariable("CALLERO_RUN"), "/tmp/callero-run"), "mail")
+        Dim name As String = "Ann " & Guid.NewGuid().ToString("N")
+        Dim site As New Site()
+        site.Get("/Contact.aspx")
+        site.Post(New Dictionary(Of String, String) From {
+            {"ctl00$Right_Content$tbName", name}, {"ctl00$Right_Content$tbAgency", "Lake Fire"},
+            {"ctl00$Right_Content$tbPhone", "555-0101"}, {"ctl00$Right_Content$tbEmail", "ann@callero.example"},
+            {"ctl00$Right_Content$tbBestTime", "mornings"}, {"ctl00$Right_Content$btnContact", "Send"}})
+        Assert.Contains("alert('Your contact information has been sent.');", site.Body)
+        Dim sent = IO.Directory.GetFiles(folder).Select(Function(f) IO.File.ReadAllText(f)).Where(Function(m) m.Contains(name)).ToList()
+        Assert.Single(sent)
+        Assert.Contains("Name: " & name & ", Agency: Lake Fire, E-mail: ann@callero.example, Phone: 555-0101, Best Time: mornings", sent(0))
+        Assert.Contains("X-Envelope-RCPT: <contact@alertdesk.example>", sent(0))
+        Assert.Contains("From: dispatch@alertdesk.example", sent(0))
+    End Sub
+End Class
