@@ -16,6 +16,7 @@ build() {
     dotnet build "$ROOT/src/CalleRo.vbproj" -nologo -v q
     dotnet build "$ROOT/stubs/SqlServer/SqlServer.vbproj" -nologo -v q
     dotnet build "$ROOT/stubs/Smtp/Smtp.vbproj" -nologo -v q
+    dotnet build "$ROOT/stubs/Tones/Tones.vbproj" -nologo -v q
 }
 
 # The contact form's mail goes to the SMTP stand-in: the code's host name resolves to this machine,
@@ -64,7 +65,7 @@ start() {
     mkdir -p "$RUN/nginx"
     start_database
     start_mail
-    setsid fastcgi-mono-server4 --applications=/:"$ROOT/src" --socket=tcp:127.0.0.1:9000 \
+    setsid fastcgi-mono-server4 --applications=/:"$ROOT/src",/tones:"$ROOT/stubs/Tones" --socket=tcp:127.0.0.1:9000 \
         >"$RUN/fastcgi.log" 2>&1 &
     echo $! >"$RUN/fastcgi.pid"
     cat >"$RUN/nginx.conf" <<CONF
