@@ -28,8 +28,13 @@ start_mail() {
         mkdir -p "$dir"
         openssl req -x509 -newkey rsa:2048 -nodes -days 365 -subj "/CN=$host" -addext "subjectAltName=DNS:$host" \
             -keyout "$dir/key.pem" -out "$dir/cert.pem" 2>/dev/null
-        cert-sync --user "$dir/cert.pem" >/dev/null
     fi
+    # Only this certificate is trusted for the name: one made for another run folder would shadow it.
+    for f in "$HOME"/.config/.mono/certs/Trust/* "$HOME"/.config/.mono/new-certs/Trust/*; do
+        { openssl x509 -inform der -in "$f" -noout -subject || openssl x509 -in "$f" -noout -subject; } 2>/dev/null |
+            grep -q "CN = $host\$" && rm -f "$f"
+    done
+    cert-sync --user "$dir/cert.pem" >/dev/null
     OPENSSL_CONF="$ROOT/stubs/Smtp/openssl.cnf" setsid dotnet "$ROOT/stubs/Smtp/bin/Debug/net10.0/Smtp.dll" "$RUN/mail" "$dir/cert.pem" "$dir/key.pem" >"$RUN/smtp.log" 2>&1 &
     echo $! >"$RUN/smtp.pid"
 }
