@@ -11,7 +11,6 @@ Public Class Site
 
     Private ReadOnly client As HttpClient
     Private ReadOnly jar As New CookieContainer()
-    Public Property Status As HttpStatusCode
     Public Property Location As String
     Public Property Body As String
     Public Property Url As String
@@ -64,31 +63,28 @@ Public Class Site
         End Get
     End Property
 
-    ''' <summary>Signs a site account in with the LoginUser control; returns where it was sent.</summary>
-    Public Function LogInUser(userName As String, password As String) As String
-        [Get]("/control/login.aspx?ReturnUrl=%2fcontrol%2fadmin.aspx")
-        Post(New Dictionary(Of String, String) From {
-            {"ctl00$adminContentPlaceholder$LoginUser$UserName", userName},
-            {"ctl00$adminContentPlaceholder$LoginUser$Password", password},
-            {"ctl00$adminContentPlaceholder$LoginUser$LoginButton", "Log In"}})
-        Return Location
-    End Function
-
     Public Const Admin As String = "admin@callero.example"
 
-    ''' <summary>Logs in on control/login.aspx with the contact log-in; returns where it was sent.</summary>
+    ''' <summary>Logs a contact in with control/login.aspx's myLogin; returns where it was sent.</summary>
     Public Function LogIn(email As String, password As String) As String
-        [Get]("/control/login.aspx")
+        Return SignIn("/control/login.aspx", "myLogin", email, password)
+    End Function
+
+    ''' <summary>Signs a site account in with the LoginUser control; returns where it was sent.</summary>
+    Public Function LogInUser(userName As String, password As String) As String
+        Return SignIn("/control/login.aspx?ReturnUrl=%2fcontrol%2fadmin.aspx", "LoginUser", userName, password)
+    End Function
+
+    Private Function SignIn(page As String, control As String, userName As String, password As String) As String
+        [Get](page)
+        Dim prefix As String = "ctl00$adminContentPlaceholder$" & control & "$"
         Post(New Dictionary(Of String, String) From {
-            {"ctl00$adminContentPlaceholder$myLogin$UserName", email},
-            {"ctl00$adminContentPlaceholder$myLogin$Password", password},
-            {"ctl00$adminContentPlaceholder$myLogin$LoginButton", "Log In"}})
+            {prefix & "UserName", userName}, {prefix & "Password", password}, {prefix & "LoginButton", "Log In"}})
         Return Location
     End Function
 
     Private Function Send(request As HttpRequestMessage) As String
         Dim response As HttpResponseMessage = client.SendAsync(request).Result
-        Status = response.StatusCode
         Location = If(response.Headers.Location Is Nothing, Nothing, New Uri(request.RequestUri, response.Headers.Location).PathAndQuery)
         Body = response.Content.ReadAsStringAsync().Result
         Url = request.RequestUri.ToString()
