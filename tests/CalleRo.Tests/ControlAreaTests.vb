@@ -17,4 +17,14 @@ Public Class ControlAreaTests
         Assert.Contains("ctl00$adminContentPlaceholder$myLogin$UserName", site.Body)
         Assert.Contains("ctl00$adminContentPlaceholder$LoginUser$UserName", site.Body)
     End Sub
+
+    <Fact>
+    Public Sub PlainPagesRenderThroughTheirMasters()
+        Dim site As New Site()
+        For Each page As String In {"About.aspx", "agencies.aspx", "aatest2.aspx", "createAccountOLD.aspx", "ChangePasswordSuccess.aspx"}
+            site.Get("/" & page)
+            Assert.Null(site.Location)
+            Assert.Matches("<img id=""ctl00_logo""(.|\n)*<h2>", site.Body)
+        Next
+    End Sub
 End Class
