@@ -116,11 +116,12 @@ stop() {
 }
 
 case "${1:-}" in
-    start) build; start; echo "CalleRo: http://127.0.0.1:8080/control/default.aspx" ;;
+    start) build; stop; start; echo "CalleRo: http://127.0.0.1:8080/control/default.aspx" ;;
     stop) stop ;;
     test)
         build
         dotnet build "$ROOT/tests/CalleRo.Tests/CalleRo.Tests.vbproj" -nologo -v q
+        stop
         trap stop EXIT
         start
         runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
