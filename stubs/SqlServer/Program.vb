@@ -355,13 +355,15 @@ Public Class RequestReader
         Return Encoding.Unicode.GetString(data, Position, data.Length - Position)
     End Function
 
+    Private Shared ReadOnly FixedSizes As New Dictionary(Of Integer, Integer) From {
+        {&H30, 1}, {&H32, 1}, {&H34, 2}, {&H38, 4}, {&H3A, 4}, {&H3B, 4}, {&H3C, 8}, {&H3D, 8}, {&H3E, 8}, {&H7A, 4}, {&H7F, 8}, {&H1F, 0}}
+
     ''' <summary>A parameter's TYPE_INFO and value, as a .NET value (Nothing for NULL).</summary>
     Public Function ParamValue() As Object
         Dim type As Integer = U8()
         Select Case type
             Case &H30, &H32, &H34, &H38, &H3A, &H3B, &H3C, &H3D, &H3E, &H7A, &H7F, &H1F ' fixed length
-                Dim sizes As New Dictionary(Of Integer, Integer) From {{&H30, 1}, {&H32, 1}, {&H34, 2}, {&H38, 4}, {&H3A, 4}, {&H3B, 4}, {&H3C, 8}, {&H3D, 8}, {&H3E, 8}, {&H7A, 4}, {&H7F, 8}, {&H1F, 0}}
-                Return Fixed(type, Take(sizes(type)))
+                Return Fixed(type, Take(FixedSizes(type)))
             Case &H26, &H68, &H6D, &H6E, &H6F, &H24
                 U8()
                 Dim n As Integer = U8()
@@ -579,15 +581,13 @@ Public Class Batch
                     outputs.Add(i)
                 End If
             Next
-            w.Byte1(&H79).Int4(status)
-            For Each i As Integer In outputs
-                Dim body As New TokenWriter()
-                body.Short2(i).BVarChar("@" & params.First(Function(p) p.Name.ToLowerInvariant() = result.Columns(i).ToLowerInvariant()).Name)
-                body.Byte1(1).Int4(0).Short2(1).TypeInfo(result.Kinds(i), result.Scales(i)).Value(result.Kinds(i), result.Scales(i), row(i))
-                w.Byte1(&HAC).Bytes(body.ToArray())
-            Next
-            Return
         End If
         w.Byte1(&H79).Int4(status)
+        For Each i As Integer In outputs
+            Dim body As New TokenWriter()
+            body.Short2(i).BVarChar("@" & params.First(Function(p) p.Name.ToLowerInvariant() = result.Columns(i).ToLowerInvariant()).Name)
+            body.Byte1(1).Int4(0).Short2(1).TypeInfo(result.Kinds(i), result.Scales(i)).Value(result.Kinds(i), result.Scales(i), result.Rows(0)(i))
+            w.Byte1(&HAC).Bytes(body.ToArray())
+        Next
     End Sub
 End Class
