@@ -12,9 +12,9 @@ Public Class Admin1
         If Session("contactFirstName") <> "" Then
 
             If Session("adminContactID") > 0 Then
-                lblWelcome.Text = "Welcome " + Session("contactFirstName") + "<div style=""font-size:10px;"">(logged in as " + Session("contactLoggedinAsFirstName") + ")<br /><a href='/control/profile.aspx?logoff=true'>(logoff " + Session("contactLoggedinAsFirstName") + ")</a></div>"
+                lblWelcome.Text = "Welcome " + Server.HtmlEncode(Session("contactFirstName")) + "<div style=""font-size:10px;"">(logged in as " + Server.HtmlEncode(Session("contactLoggedinAsFirstName")) + ")<br /><a href='/control/profile.aspx?logoff=true'>(logoff " + Server.HtmlEncode(Session("contactLoggedinAsFirstName")) + ")</a></div>"
             Else
-                lblWelcome.Text = "Welcome " + Session("contactFirstName") + "  <a href='/control/profile.aspx?logoff=true'>(logoff)</a>"
+                lblWelcome.Text = "Welcome " + Server.HtmlEncode(Session("contactFirstName")) + "  <a href='/control/profile.aspx?logoff=true'>(logoff)</a>"
             End If
 
             lblWelcome.Visible = True

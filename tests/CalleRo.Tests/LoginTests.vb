@@ -6,6 +6,12 @@ Public Class LoginTests
         Assert.Equal("/control/profile.aspx", site.LogIn(Site.Admin, "admin"))
         Assert.Equal("/control/profile.aspx", site.Follow("/control/default.aspx"))
         Assert.Contains("Welcome Alex  <a href='/control/profile.aspx?logoff=true'>(logoff)</a>", site.Body)
+        Dim email As String = Db.NewContact("pw")
+        Db.Scalar("UPDATE contact SET contactFirstName = '<i>Ivy</i>' WHERE contactEmail = @p0", email)
+        Dim member As New Site()
+        member.LogIn(email, "pw")
+        member.Get("/control/profile.aspx")
+        Assert.Contains("Welcome &lt;i&gt;Ivy&lt;/i&gt;  <a href=", member.Body)
     End Sub
 
     <Fact>
