@@ -78,9 +78,9 @@ Public Class AddMember
             End If
 
         Catch sqlex As SqlException
-
+            runjQueryCode("alert('The member could not be added.');")
         Catch ex As Exception
-
+            runjQueryCode("alert('The member could not be added.');")
         End Try
     End Sub
 
@@ -164,9 +164,9 @@ Public Class AddMember
             End Using
 
         Catch sqlex As SqlException
-
+            runjQueryCode("alert('The contact could not be linked to the organization.');")
         Catch ex As Exception
-
+            runjQueryCode("alert('The contact could not be linked to the organization.');")
         End Try
     End Sub
 

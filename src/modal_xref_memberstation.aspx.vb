@@ -97,12 +97,14 @@ Public Class modal_xref_memberstation
                 End Using
                 sqlConnection.Close()
 
-                'return to calling page
-                Response.Redirect(Request.UrlReferrer.ToString())
+                'return to calling page, or to the members list when the browser sent none
+                Response.Redirect(If(Request.UrlReferrer Is Nothing, "/control/members.aspx", Request.UrlReferrer.ToString()))
             End Using
 
         Catch ex As SqlException
+            ClientScript.RegisterStartupScript(Me.GetType(), "SaveFailed", "alert('The member could not be linked to the station.');", True)
         Catch ex As Exception
+            ClientScript.RegisterStartupScript(Me.GetType(), "SaveFailed", "alert('The member could not be linked to the station.');", True)
         End Try
     End Sub
 End Class

@@ -51,14 +51,24 @@ Public Class AdminPagesTests
         admin.Get("/control/AddMember.aspx")
         admin.Post(New Dictionary(Of String, String) From {{Pane & "tbContactPhone", cell}, {Pane & "btnCheckContact", "Check"}})
         Assert.Contains(Pane & "contactFirstName", admin.Body)
-        admin.Post(New Dictionary(Of String, String) From {
-            {Pane & "ddlOrganizations", "1"}, {Pane & "contactFirstName", "Newton"}, {Pane & "contactLastName", "Added"},
-            {Pane & "contactEmail", cell & "@callero.example"}, {Pane & "contactCellNumber", cell},
-            {Pane & "contactCarrierID", "2"}, {Pane & "contactPassword", "secret"}, {Pane & "InsertButton", "Add member"}})
+        admin.Post(NewMemberForm("1", "Newton", cell, cell & "@callero.example"))
         Assert.Equal("/control/members.aspx", admin.Location)
         admin.Get("/control/members.aspx")
         Assert.Contains("Newton Added (" & cell & "@callero.example, " & cell & ")", admin.Body)
+        admin.Get("/control/AddMember.aspx")
+        admin.Post(New Dictionary(Of String, String) From {{Pane & "tbContactPhone", cell & "0"}, {Pane & "btnCheckContact", "Check"}})
+        admin.Post(NewMemberForm("1", "Twice", cell & "0", cell & "@callero.example"))
+        Assert.Null(admin.Location)
+        Assert.Contains("alert('The member could not be added.');", admin.Body)
     End Sub
+
+    ''' <summary>The new-member form's fields, posted with its button.</summary>
+    Private Shared Function NewMemberForm(orgID As String, firstName As String, cell As String, email As String) As Dictionary(Of String, String)
+        Return New Dictionary(Of String, String) From {
+            {Pane & "ddlOrganizations", orgID}, {Pane & "contactFirstName", firstName}, {Pane & "contactLastName", "Added"},
+            {Pane & "contactEmail", email}, {Pane & "contactCellNumber", cell},
+            {Pane & "contactCarrierID", "2"}, {Pane & "contactPassword", "secret"}, {Pane & "InsertButton", "Add member"}}
+    End Function
 
     <Fact>
     Public Sub KnownCellNumberOpensTheDialogThatLinksTheContactToAnOrganization()
@@ -77,10 +87,7 @@ Public Class AdminPagesTests
         Dim orgID As Integer = CInt(Db.Scalar("INSERT INTO Organization (orgName) VALUES ('Not mine') RETURNING orgID"))
         admin.Get("/control/AddMember.aspx")
         admin.Post(New Dictionary(Of String, String) From {{Pane & "tbContactPhone", "000"}, {Pane & "btnCheckContact", "Check"}})
-        admin.Post(New Dictionary(Of String, String) From {
-            {Pane & "ddlOrganizations", CStr(orgID)}, {Pane & "contactFirstName", "Not"}, {Pane & "contactLastName", "Added"},
-            {Pane & "contactEmail", "not" & orgID & "@callero.example"}, {Pane & "contactCellNumber", "888" & orgID},
-            {Pane & "contactCarrierID", "2"}, {Pane & "contactPassword", "secret"}, {Pane & "InsertButton", "Add member"}})
+        admin.Post(NewMemberForm(CStr(orgID), "Not", "888" & orgID, "not" & orgID & "@callero.example"))
         Assert.Null(admin.Location)
         Assert.Equal(0, CInt(Db.Scalar("SELECT count(*) FROM contact WHERE contactCellNumber = @p0", "888" & orgID)))
     End Sub
@@ -93,6 +100,11 @@ Public Class AdminPagesTests
         Assert.Equal("/control/modal_xref_memberstation.aspx", admin.Location)
         admin.Get("/control/members.aspx")
         Assert.Matches("<td>" & memberID & "</td>(.(?!</table>))*Lake Township Fire - Station #7", admin.Body.Replace(vbLf, " "))
+        admin.Get("/control/modal_xref_memberstation.aspx")
+        admin.SendsReferrer = False
+        admin.Post(New Dictionary(Of String, String) From {{"ddlMembers", CStr(memberID)}, {"ddlStations", "1"}, {"__EVENTTARGET", "save"}})
+        Assert.Equal("/control/members.aspx", admin.Location)
+        Assert.Equal(1, CInt(Db.Scalar("SELECT count(*) FROM xref_Contact_Station WHERE contactID = @p0 AND stationID = 1", memberID)))
     End Sub
 
     <Fact>

@@ -14,6 +14,8 @@ Public Class Site
     Public Property Location As String
     Public Property Body As String
     Public Property Url As String
+    ''' <summary>False to send no Referer header, as a browser that withholds it.</summary>
+    Public Property SendsReferrer As Boolean = True
 
     Public Sub New()
         client = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = jar})
@@ -22,7 +24,7 @@ Public Class Site
     ''' <summary>Gets a page, with the current page as referrer, as a followed link sends it.</summary>
     Public Function [Get](path As String) As String
         Dim request As New HttpRequestMessage(HttpMethod.Get, Base & path)
-        If Url IsNot Nothing Then request.Headers.Referrer = New Uri(Url)
+        If Url IsNot Nothing AndAlso SendsReferrer Then request.Headers.Referrer = New Uri(Url)
         Return Send(request)
     End Function
 
@@ -47,7 +49,7 @@ Public Class Site
         Dim action As String = WebUtility.HtmlDecode(Regex.Match(Body, "<form method=""post"" action=""([^""]*)""").Groups(1).Value)
         Dim request As New HttpRequestMessage(HttpMethod.Post, New Uri(New Uri(Url), action))
         request.Content = New FormUrlEncodedContent(form)
-        request.Headers.Referrer = New Uri(Url)
+        If SendsReferrer Then request.Headers.Referrer = New Uri(Url)
         Return Send(request)
     End Function
 
