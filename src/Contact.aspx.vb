@@ -25,10 +25,11 @@ Public Class Contact
             smtp.EnableSsl = True
             smtp.Host = "smtp.office365.com"
             smtp.Send(myMail)
-            ' Registered only after Send returns, so a failed send shows no alert.
+            ' Registered only after Send returns; a failed send shows the failure alert below.
             ClientScript.RegisterStartupScript(Me.GetType(), "ContactSent", "alert('Your contact information has been sent.');", True)
 
         Catch ex As Exception
+            ClientScript.RegisterStartupScript(Me.GetType(), "ContactFailed", "alert('Your contact information could not be sent. Please try again later.');", True)
         End Try
     End Sub
 End Class
