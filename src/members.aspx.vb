@@ -132,9 +132,11 @@ Public Class Members
         Catch ex As SqlException
             sqlConnection5.Close()
             sqlConnection5.Dispose()
+            ClientScript.RegisterStartupScript(Me.GetType(), "DeleteFailed", "alert('The station could not be removed from the member.');", True)
         Catch ex2 As Exception
             sqlConnection5.Close()
             sqlConnection5.Dispose()
+            ClientScript.RegisterStartupScript(Me.GetType(), "DeleteFailed", "alert('The station could not be removed from the member.');", True)
         End Try
 
 

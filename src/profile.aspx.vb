@@ -21,8 +21,8 @@ Public Class profile
                 ' Clearing the admin ID means the next logoff clears the whole session instead.
                 Session("adminContactID") = Nothing
                 Session("contactLoggedinAsFirstName") = Nothing
-                ' Returns the admin to the page that linked to logoff.
-                Response.Redirect(Request.UrlReferrer.ToString)
+                ' Returns the admin to the page that linked to logoff, or to this page when none is sent.
+                Response.Redirect(If(Request.UrlReferrer Is Nothing, "/control/profile.aspx", Request.UrlReferrer.ToString))
             Else 'if not...then kill the session
                 Session.Clear()
                 Response.Redirect("/control/login.aspx")
@@ -197,8 +197,10 @@ Public Class profile
             Me.gvAlertsSettings.DataBind()
             Me.accordionProfile.SelectedIndex = 2
         Catch ex As SqlException
+            ClientScript.RegisterStartupScript(Me.GetType(), "StationsFailed", "alert('Your stations could not be saved.');", True)
             Return
         Catch ex As Exception
+            ClientScript.RegisterStartupScript(Me.GetType(), "StationsFailed", "alert('Your stations could not be saved.');", True)
             Return
         End Try
     End Sub

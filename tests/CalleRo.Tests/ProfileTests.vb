@@ -55,7 +55,6 @@ Public Class ProfileTests
         site.Post(New Dictionary(Of String, String) From {{Pane & "chklistStations$2", site.Checkbox(Pane & "chklistStations$2")}, {Pane & "btnUpdateStations", "Save stations"}})
         site.Get("/control/profile.aspx")
         Dim child As String = "gvAlertsSettings$ctl02$gvChild$ctl02$"
-        IO.File.WriteAllText("/tmp/body.html", site.Body)
         Assert.True(Checked(child & "ctl00") AndAlso Not Checked(child & "ctl01"))
         site.Post(New Dictionary(Of String, String) From {
             {"__EVENTTARGET", Pane & child & "ctl04"}, {Pane & child & "ctl01", "on"}, {Pane & child & "ctl03", "on"}})
