@@ -15,27 +15,28 @@ Public Class AA_CSS
     ''' with none, the labels keep their markup text.
     ''' </summary>
     Private Sub GetLastDispatch()
-        Dim sqlConn As New SqlConnection(My.Settings.TonesToTextConnectionString)
-        Dim sqlComm As New SqlCommand()
+        Using sqlConn As New SqlConnection(My.Settings.TonesToTextConnectionString)
+            Dim sqlComm As New SqlCommand()
 
-        With sqlComm
-            .Connection = sqlConn
-            .CommandType = CommandType.StoredProcedure
-            .CommandText = "dbo.GetLastDispatch"
-        End With
+            With sqlComm
+                .Connection = sqlConn
+                .CommandType = CommandType.StoredProcedure
+                .CommandText = "dbo.GetLastDispatch"
+            End With
 
-        sqlConn.Open()
-        Dim reader As SqlDataReader
-        ' CloseConnection closes the connection when the reader is closed.
-        reader = sqlComm.ExecuteReader(CommandBehavior.CloseConnection)
+            sqlConn.Open()
+            Dim reader As SqlDataReader
+            ' CloseConnection closes the connection when the reader is closed.
+            reader = sqlComm.ExecuteReader(CommandBehavior.CloseConnection)
 
-        While reader.Read
-            lblLastDispatch.Text = reader("StationName").ToString + " - " + reader("recording").ToString
-            ' Station and timestamp are URL-encoded so spaces or ampersands cannot split the query
-            ' string.
-            lblDispatchLink.Text = "<a data-href=""miniplayer.aspx?recordingid=" + reader("recordingID").ToString + "&station=" + Server.UrlEncode(reader("StationName").ToString) + "&timestamp=" + Server.UrlEncode(reader("Recording").ToString) + """>&nbsp;<i class=""icon-volume-down""></i></a>"
-        End While
-        sqlConn.Close()
+            While reader.Read
+                lblLastDispatch.Text = reader("StationName").ToString + " - " + reader("recording").ToString
+                ' Station and timestamp are URL-encoded so spaces or ampersands cannot split the query
+                ' string.
+                lblDispatchLink.Text = "<a data-href=""miniplayer.aspx?recordingid=" + reader("recordingID").ToString + "&station=" + Server.UrlEncode(reader("StationName").ToString) + "&timestamp=" + Server.UrlEncode(reader("Recording").ToString) + """>&nbsp;<i class=""icon-volume-down""></i></a>"
+            End While
+            sqlConn.Close()
+        End Using
 
     End Sub
 End Class

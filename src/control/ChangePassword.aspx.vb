@@ -17,6 +17,7 @@ Public Class ChangePassword1
 
     Protected Sub btnChangePW_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnChangePW.Click
         Dim returnMsg As String
+        If Not Page.IsValid Then Exit Sub
         Try
             Dim constr As String = ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString
             Using con As New SqlConnection(constr)
