@@ -24,7 +24,7 @@
                             <asp:BoundField DataField="contactID" HeaderText="ID" />
                             <asp:TemplateField HeaderText="Member">
                                 <ItemTemplate>
-                                    <%# Eval("memberName") %> (<%# Eval("contactEmail") %>, <%# Eval("contactCellNumber") %>)
+                                    <%# HttpUtility.HtmlEncode(Eval("memberName")) %> (<%# Eval("contactEmail") %>, <%# Eval("contactCellNumber") %>)
                                     <asp:LinkButton ID="btnLoginAs" runat="server" Text="log in as" OnCommand="btnLoginAs_Command"
                                         CommandArgument='<%# Eval("contactID") + "|" + Eval("contactFirstName") %>' />
                                     <asp:Literal ID="lit1" runat="server" Text="<div id='trCollapseGrid' style='display:none'>" />

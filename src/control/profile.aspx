@@ -17,7 +17,7 @@
                 <Content>
                     <asp:FormView ID="FormViewPersonalInfo" runat="server" DataSourceID="sqlProfilePersonal">
                         <ItemTemplate>
-                            <p><%# Eval("contactFirstName") %> <%# Eval("contactLastName") %>, <%# Eval("contactEmail") %>, cell <%# Eval("contactCellNumber") %> (<%# Eval("carrierName") %>)</p>
+                            <p><%# HttpUtility.HtmlEncode(Eval("contactFirstName")) %> <%# HttpUtility.HtmlEncode(Eval("contactLastName")) %>, <%# Eval("contactEmail") %>, cell <%# Eval("contactCellNumber") %> (<%# Eval("carrierName") %>)</p>
                             <asp:LinkButton ID="btnEdit" runat="server" CommandName="Edit" Text="Edit" />
                         </ItemTemplate>
                         <EditItemTemplate>

@@ -12,6 +12,9 @@ Public Class LoginTests
         member.LogIn(email, "pw")
         member.Get("/control/profile.aspx")
         Assert.Contains("Welcome &lt;i&gt;Ivy&lt;/i&gt;  <a href=", member.Body)
+        Assert.DoesNotContain("<i>Ivy</i>", member.Body)
+        site.Get("/control/members.aspx")
+        Assert.Contains("&lt;i&gt;Ivy&lt;/i&gt; Member (" & email, site.Body)
     End Sub
 
     <Fact>
