@@ -31,7 +31,7 @@ Public Class AddMember
                 command.Connection = con
                 command.CommandType = CommandType.Text
                 command.CommandText = "SELECT contactID FROM contact WHERE contactCellNumber = @contactCellNumber"
-                command.Parameters.AddWithValue("@contactCellNumber", tbContactPhone.Text.ToString())
+                command.Parameters.AddWithValue("@contactCellNumber", tbContactPhone.Text)
                 intContactID = CInt(command.ExecuteScalar())
             End Using
         End Using
@@ -85,7 +85,6 @@ Public Class AddMember
     End Sub
 
     Sub Build_ddlMyOrgs()
-        Dim intRows As Integer
         Dim myOrgs As New DataTable
         Dim sqlCon As New System.Data.SqlClient.SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
         Using (sqlCon)
@@ -102,7 +101,6 @@ Public Class AddMember
 
                 Using sqla As New SqlDataAdapter(sqlCmd)
                     sqla.Fill(myOrgs)
-                    intRows = myOrgs.Rows.Count
                 End Using
 
             End Using

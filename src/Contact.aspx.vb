@@ -17,7 +17,7 @@ Public Class Contact
             ' Replaces the sender given to the constructor; the recipient is unchanged.
             myMail.From = New MailAddress("dispatch@alertdesk.example")
             myMail.Subject = "Website contact form"
-            myMail.Body = body.ToString()
+            myMail.Body = body
             myMail.IsBodyHtml = False
             Dim smtp As New SmtpClient()
             smtp.Credentials = New Net.NetworkCredential("dispatch@alertdesk.example", "<smtp-password>")

@@ -40,7 +40,6 @@ Public Class Members
     Private Function GetChildTableData() As DataTable
         'child GridView Data
         Dim dt1 As New DataTable
-        Dim rowcount As Integer
         Using sqlConnection1 As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
             sqlConnection1.Open()
             Using cmd1 As New SqlCommand
@@ -52,7 +51,6 @@ Public Class Members
                 End With
                 Using sdr1 As New SqlDataAdapter(cmd1)
                     sdr1.Fill(dt1)
-                    rowcount = dt1.Rows.Count
                 End Using
             End Using
             sqlConnection1.Close()

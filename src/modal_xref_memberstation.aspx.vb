@@ -18,7 +18,6 @@ Public Class modal_xref_memberstation
     Private Sub LoadMembers()
         'CONTACTS RECORDS for current user
         Dim dt As New DataTable
-        Dim rowcount As Integer
 
         Using sqlConnection1 As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
             sqlConnection1.Open()
@@ -31,7 +30,6 @@ Public Class modal_xref_memberstation
                 End With
                 Using sdr1 As New SqlDataAdapter(cmd1)
                     sdr1.Fill(dt)
-                    rowcount = dt.Rows.Count
                 End Using
             End Using
             sqlConnection1.Close()
@@ -47,7 +45,6 @@ Public Class modal_xref_memberstation
     Private Sub LoadStations()
         'load stations for the current contact to list as dropdown list.
         Dim dt As New DataTable
-        Dim rowcount As Integer
 
         'gvStations Data
         Using sqlConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
@@ -61,7 +58,6 @@ Public Class modal_xref_memberstation
                 End With
                 Using sdr1 As New SqlDataAdapter(cmd1)
                     sdr1.Fill(dt)
-                    rowcount = dt.Rows.Count
                 End Using
             End Using
             sqlConnection.Close()

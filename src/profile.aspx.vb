@@ -72,7 +72,6 @@ Public Class profile
     ''' </summary>
     Private Function GetChildTableData() As DataTable
         Dim table As New DataTable()
-        Dim iRows As Integer
         Using connection As New SqlConnection(
             ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
             connection.Open()
@@ -83,7 +82,6 @@ Public Class profile
                 command.Parameters.AddWithValue("contactID", Session("contactID"))
                 Using Data As New SqlDataAdapter(command)
                     Data.Fill(table)
-                    iRows = table.Rows.Count
                 End Using
             End Using
             connection.Close()
@@ -187,7 +185,7 @@ Public Class profile
                     command.CommandType = CommandType.StoredProcedure
                     command.CommandText = "UpdateUserStationList"
                     command.Parameters.AddWithValue("contactID", Session("contactID"))
-                    command.Parameters.AddWithValue("stationID", stationList.ToString)
+                    command.Parameters.AddWithValue("stationID", stationList)
                     command.ExecuteNonQuery()
                 End Using
                 connection.Close()
@@ -219,9 +217,7 @@ Public Class profile
                 command.CommandText = "SELECT stationID FROM [xref_Contact_Station] WHERE contactID = @contactID"
                 command.Parameters.AddWithValue("@contactID", Session("contactID"))
                 Dim reader As SqlDataReader = command.ExecuteReader()
-                Dim versionDB As String
                 While reader.Read
-                    versionDB = reader.Item("stationID").ToString
                     Dim item As ListItem = chklistStations.Items.FindByValue(reader.Item("stationID").ToString)
                     If item IsNot Nothing Then
                         item.Selected = True

@@ -28,8 +28,8 @@ Public Class ChangePassword1
                     command.CommandText = "UpdateUserPassword"
 
                     command.Parameters.AddWithValue("contactID", Session("contactID"))
-                    command.Parameters.AddWithValue("contactCurrentPassword", tbCurrentPW.Text.ToString())
-                    command.Parameters.AddWithValue("contactNewPassword", tbPassword.Text.ToString())
+                    command.Parameters.AddWithValue("contactCurrentPassword", tbCurrentPW.Text)
+                    command.Parameters.AddWithValue("contactNewPassword", tbPassword.Text)
 
                     returnMsg = CStr(command.ExecuteScalar())
 
@@ -39,9 +39,9 @@ Public Class ChangePassword1
             End Using
 
         Catch sqlex As SqlException
-            returnMsg = sqlex.Message.ToString()
+            returnMsg = sqlex.Message
         Catch ex As Exception
-            returnMsg = ex.Message.ToString()
+            returnMsg = ex.Message
         End Try
 
         Select Case returnMsg
