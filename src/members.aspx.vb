@@ -39,23 +39,23 @@ Public Class Members
     End Function
     Private Function GetChildTableData() As DataTable
         'child GridView Data
-        Dim dt1 As New DataTable
-        Using sqlConnection1 As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
-            sqlConnection1.Open()
-            Using cmd1 As New SqlCommand
-                With cmd1
-                    .Connection = sqlConnection1
+        Dim dt As New DataTable
+        Using sqlConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
+            sqlConnection.Open()
+            Using cmd As New SqlCommand
+                With cmd
+                    .Connection = sqlConnection
                     .CommandType = CommandType.StoredProcedure
                     .CommandText = "GetContactUsers"
                     .Parameters.AddWithValue("contactID", Session("contactID"))
                 End With
-                Using sdr1 As New SqlDataAdapter(cmd1)
-                    sdr1.Fill(dt1)
+                Using sdr As New SqlDataAdapter(cmd)
+                    sdr.Fill(dt)
                 End Using
             End Using
-            sqlConnection1.Close()
+            sqlConnection.Close()
         End Using
-        Return dt1
+        Return dt
     End Function
     Protected Sub gvMembers_RowDataBound(sender As Object, e As System.Web.UI.WebControls.GridViewRowEventArgs) Handles gvMembers.RowDataBound
         If e.Row.RowType = DataControlRowType.DataRow Then
@@ -105,35 +105,35 @@ Public Class Members
         Dim CommandArguments As Array = Split(e.CommandArgument, "|")
 
         'DELETE Member FROM X-Ref TABLE
-        Dim sqlConnection5 As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
-        Dim cmd8 As SqlCommand
-        cmd8 = New SqlCommand
+        Dim sqlConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
+        Dim cmd As SqlCommand
+        cmd = New SqlCommand
         Try
-            Using cmd8
-                With cmd8
-                    .Connection = sqlConnection5
+            Using cmd
+                With cmd
+                    .Connection = sqlConnection
                     .CommandType = CommandType.StoredProcedure
                     .CommandText = "dbo_DeleteMemberStation"
                     .Parameters.AddWithValue("aContactID", CommandArguments(0))
                     .Parameters.AddWithValue("aStationID", CommandArguments(1))
                 End With
             End Using
-            sqlConnection5.Open()
-            cmd8.ExecuteNonQuery()
-            sqlConnection5.Close()
-            sqlConnection5.Dispose()
+            sqlConnection.Open()
+            cmd.ExecuteNonQuery()
+            sqlConnection.Close()
+            sqlConnection.Dispose()
 
 
             gvMembers.DataSource = GetParentTableData()
             gvMembers.DataBind()
 
         Catch ex As SqlException
-            sqlConnection5.Close()
-            sqlConnection5.Dispose()
+            sqlConnection.Close()
+            sqlConnection.Dispose()
             ClientScript.RegisterStartupScript(Me.GetType(), "DeleteFailed", "alert('The station could not be removed from the member.');", True)
         Catch ex2 As Exception
-            sqlConnection5.Close()
-            sqlConnection5.Dispose()
+            sqlConnection.Close()
+            sqlConnection.Dispose()
             ClientScript.RegisterStartupScript(Me.GetType(), "DeleteFailed", "alert('The station could not be removed from the member.');", True)
         End Try
 

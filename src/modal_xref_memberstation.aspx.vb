@@ -19,20 +19,20 @@ Public Class modal_xref_memberstation
         'CONTACTS RECORDS for current user
         Dim dt As New DataTable
 
-        Using sqlConnection1 As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
-            sqlConnection1.Open()
-            Using cmd1 As New SqlCommand
-                With cmd1
-                    .Connection = sqlConnection1
+        Using sqlConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
+            sqlConnection.Open()
+            Using cmd As New SqlCommand
+                With cmd
+                    .Connection = sqlConnection
                     .CommandType = CommandType.StoredProcedure
                     .CommandText = "[GetContactUserList]"
                     .Parameters.AddWithValue("contactID", Session("contactID"))
                 End With
-                Using sdr1 As New SqlDataAdapter(cmd1)
-                    sdr1.Fill(dt)
+                Using sdr As New SqlDataAdapter(cmd)
+                    sdr.Fill(dt)
                 End Using
             End Using
-            sqlConnection1.Close()
+            sqlConnection.Close()
         End Using
 
 
@@ -49,15 +49,15 @@ Public Class modal_xref_memberstation
         'gvStations Data
         Using sqlConnection As New SqlConnection(ConfigurationManager.ConnectionStrings("TonestoTextConnectionString").ConnectionString)
             sqlConnection.Open()
-            Using cmd1 As New SqlCommand
-                With cmd1
+            Using cmd As New SqlCommand
+                With cmd
                     .Connection = sqlConnection
                     .CommandType = CommandType.StoredProcedure
                     .CommandText = "GetContactStations"
                     .Parameters.AddWithValue("contactID", Session("contactID"))
                 End With
-                Using sdr1 As New SqlDataAdapter(cmd1)
-                    sdr1.Fill(dt)
+                Using sdr As New SqlDataAdapter(cmd)
+                    sdr.Fill(dt)
                 End Using
             End Using
             sqlConnection.Close()
